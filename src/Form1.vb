@@ -87,12 +87,12 @@ Public Class Form1
                 fsuipc.FSUIPC_Get(su_token, 40, txt)
                 Dim avion_nombre2 As String
                 Dim row As DataRow
-                ' Hex adds no padding, so a slot whose first four bytes are zero yields "&H0000"
-                ' and is skipped.
-                avion_nombre2 = "&H" & Hex(txt(3)) & Hex(txt(2)) & Hex(txt(1)) & Hex(txt(0))
-                If avion_nombre2 <> "&H0000" Then
+                ' Two hex digits a byte, so a slot whose first four bytes are zero yields
+                ' "&H00000000" and is skipped.
+                avion_nombre2 = "&H" & Hex(txt(3)).PadLeft(2, "0") & Hex(txt(2)).PadLeft(2, "0") & Hex(txt(1)).PadLeft(2, "0") & Hex(txt(0)).PadLeft(2, "0")
+                If avion_nombre2 <> "&H00000000" Then
                     row = Planes.NewRow
-                    row("ID") = "&H" & Hex(txt(3)) & Hex(txt(2)) & Hex(txt(1)) & Hex(txt(0))
+                    row("ID") = avion_nombre2
                     For i = 22 To 36
                         If txt(i) <> 0 Then
                             avion_nombre = avion_nombre + Chr(txt(i))
@@ -236,9 +236,9 @@ Public Class Form1
             ' order: 0 ID, 1 Flight, 2 Latitude, 3 longitude, 5 Heading, 8 Destination, 10
             ' Distance TD, 11 Distance TU.
             For c = 0 To contador - 1
-                If Planes.Rows(c).Item(0) <> "&H0000" Then
+                If Planes.Rows(c).Item(0) <> "&H00000000" Then
                     For d = c To contador - 1
-                        If Planes.Rows(d).Item(0) <> "&H0000" Then
+                        If Planes.Rows(d).Item(0) <> "&H00000000" Then
                             distanc = Funciones_ADF.distance(Val(Planes.Rows(c).Item(2)), Val(Planes.Rows(c).Item(3)), Val(Planes.Rows(d).Item(2)), Val(Planes.Rows(d).Item(3)), "N")
                             ' The threshold depends only on row c's distance to destination.
                             ' Within Reduced nm it is Minimo; beyond that it is half of Minimo (7
@@ -421,6 +421,7 @@ Public Class Form1
     ''' the slot afterwards, so the id is still set while the commands are written.
     ''' </summary>
     Private Sub Conflict1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Conflict1.Tick
+        Conflict1.Stop()
         Dim contador As Integer
         Dim su_token, su_result, su_valor As Integer
         For contador = 0 To 20
@@ -437,6 +438,7 @@ Public Class Form1
     End Sub
 
     Private Sub Conflict2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Conflict2.Tick
+        Conflict2.Stop()
         Dim contador As Integer
         Dim su_token, su_result, su_valor As Integer
         For contador = 0 To 20
@@ -453,6 +455,7 @@ Public Class Form1
     End Sub
 
     Private Sub Conflict3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Conflict3.Tick
+        Conflict3.Stop()
         Dim contador As Integer
         Dim su_token, su_result, su_valor As Integer
         For contador = 0 To 20
@@ -500,7 +503,7 @@ Public Class Form1
             If contador > -1 Then
                 Dim strLine As String = objStreamReader.ReadLine()
                 If Not strLine Like ";*" Then
-                    Dim values As Object = strLine.Split(",")
+                    Dim values As Object() = strLine.Split(",")
                     ' The Airports columns must exist before this call. Fields map by position,
                     ' lines with more than four fields throw, and lines with fewer leave the rest
                     ' empty. Lines starting with ";" are skipped.
@@ -555,6 +558,9 @@ Public Class Form1
         Airports.Columns.Add("Latitude", System.Type.GetType("System.Single"))
         Airports.Columns.Add("Longitude", System.Type.GetType("System.Single"))
         Airports.Columns.Add("Altitude", System.Type.GetType("System.Single"))
+        ' Mono's DataGrid throws when it loses the focus while it has no data source.
+        DataGrid1.DataSource = Planes
+        DataGrid2.DataSource = Conflict
 
         lee_Airports()
         Minimo.Value = Val(INIWrapper.GetINIValue(Application.StartupPath + "\FSAIS.INI", "Options", "Min Separation"))
