@@ -6,13 +6,14 @@
 Public Module fsuipc
 
     Private Class Request
+        Public Token As Integer
         Public Offset As Integer
         Public Size As Integer
         Public Data As Byte()
     End Class
 
     Private statePath As String
-    Private pending As New Dictionary(Of Integer, Request)
+    Private pending As New List(Of Request)
     Private answers As New Dictionary(Of Integer, Byte())
     Private lastToken As Integer
 
@@ -41,7 +42,7 @@ Public Module fsuipc
     Private Function Queue(ByVal offset As Integer, ByVal size As Integer, ByVal data As Byte(), ByRef token As Integer, ByRef result As Integer) As Boolean
         lastToken += 1
         token = lastToken
-        pending.Add(token, New Request With {.Offset = offset, .Size = size, .Data = data})
+        pending.Add(New Request With {.Token = token, .Offset = offset, .Size = size, .Data = data})
         result = 0
         Return True
     End Function
@@ -72,15 +73,14 @@ Public Module fsuipc
             Next
         Next
         answers.Clear()
-        For Each item As KeyValuePair(Of Integer, Request) In pending
-            Dim request As Request = item.Value
+        For Each request As Request In pending
             If request.Data IsNot Nothing Then
                 Array.Copy(request.Data, 0, memory, request.Offset, request.Size)
                 Console.WriteLine("FSUIPC write &H{0:X4} = &H{1:X}", request.Offset, BitConverter.ToInt32(request.Data, 0))
             Else
                 Dim answer(request.Size - 1) As Byte
                 Array.Copy(memory, request.Offset, answer, 0, request.Size)
-                answers.Add(item.Key, answer)
+                answers.Add(request.Token, answer)
             End If
         Next
         pending.Clear()
