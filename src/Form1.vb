@@ -174,10 +174,9 @@ Public Class Form1
                     If Filter.Text = avion_destino OrElse Filter.Text = "*" Then
                         Dim arrayair
                         ' Quotes are doubled for the Select expression. If no airport matches,
-                        ' arrayair(0) throws. The Catch then ends the whole refresh before
-                        ' DataGrid1 is rebound and before calcula_conflicto runs.
+                        ' Distance TD stays empty and calcula_conflicto passes the aircraft by.
                         arrayair = Airports.Select("ICAO = '" & avion_destino.Replace("'", "''") & "'")
-                        row("Distance TD") = Funciones_ADF.distance(row("Latitude"), row("Longitude"), arrayair(0).item(1), arrayair(0).item(2), "N")
+                        If arrayair.Length > 0 Then row("Distance TD") = Funciones_ADF.distance(row("Latitude"), row("Longitude"), arrayair(0).item(1), arrayair(0).item(2), "N")
                         row("Distance TU") = Funciones_ADF.distance(row("Latitude"), row("Longitude"), ULatitude, ULongitude, "N")
                         If txt(16) <> 0 Then
                             avion_pista = Str(txt(16))
@@ -234,9 +233,11 @@ Public Class Form1
             ' d starts at c, so each pair is visited once. The c = d pair drops out at the Flight
             ' comparison, as does any pair sharing a flight name. Indexes follow the Planes column
             ' order: 0 ID, 1 Flight, 2 Latitude, 3 longitude, 5 Heading, 8 Destination, 10
-            ' Distance TD, 11 Distance TU.
+            ' Distance TD, 11 Distance TU. A row with no Distance TD (its destination is not in
+            ' the airports file) has no threshold, so it and its pairs, all on that destination,
+            ' are passed by.
             For c = 0 To contador - 1
-                If Planes.Rows(c).Item(0) <> "&H00000000" Then
+                If Planes.Rows(c).Item(0) <> "&H00000000" And Not IsDBNull(Planes.Rows(c).Item(10)) Then
                     For d = c To contador - 1
                         If Planes.Rows(d).Item(0) <> "&H00000000" Then
                             distanc = Funciones_ADF.distance(Val(Planes.Rows(c).Item(2)), Val(Planes.Rows(c).Item(3)), Val(Planes.Rows(d).Item(2)), Val(Planes.Rows(d).Item(3)), "N")
@@ -251,7 +252,7 @@ Public Class Form1
                                 distanc2 = Val(Minimo.Value) / 2
                                 a = 2
                             End If
-                            If distanc < distanc2 And Planes.Rows(c).Item(1) <> Planes.Rows(d).Item(1) And Planes.Rows(c).Item(8) = Planes.Rows(d).Item(8) And Math.Abs(Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5))) < Val(Diferencia.Value) Then
+                            If distanc < distanc2 And Planes.Rows(c).Item(1) <> Planes.Rows(d).Item(1) And Planes.Rows(c).Item(8) = Planes.Rows(d).Item(8) And Math.Abs((Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5)) + 540) Mod 360 - 180) < Val(Diferencia.Value) Then
                                 ' A result of 1 moves row c and 2 moves row d. Any other result is
                                 ' listed with no distances and moves nothing.
                                 Avion = Funciones_ADF.atras(Val(Planes.Rows(c).Item(2)), Val(Planes.Rows(c).Item(3)), Val(Planes.Rows(d).Item(2)), Val(Planes.Rows(d).Item(3)), Val(Planes.Rows(c).Item(5)))
@@ -260,7 +261,7 @@ Public Class Form1
                                 conf("Flight2") = Trim(Planes.Rows(d).Item(1))
                                 conf("Airport") = Trim(Planes.Rows(d).Item(8))
                                 conf("Separation") = distanc
-                                conf("HDG diff") = Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5))
+                                conf("HDG diff") = (Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5)) + 540) Mod 360 - 180
                                 conf("To Move") = Avion
                                 If Avion = 1 Then
                                     conf("Distance TD") = Val(Planes.Rows(c).Item(10))
@@ -498,19 +499,23 @@ Public Class Form1
         Dim contador As Integer
         Dim objStreamReader As StreamReader
         objStreamReader = File.OpenText(Application.StartupPath + "\Airports_FS2004.csv")
-        Do
-            contador = objStreamReader.Peek()
-            If contador > -1 Then
-                Dim strLine As String = objStreamReader.ReadLine()
-                If Not strLine Like ";*" Then
-                    Dim values As Object() = strLine.Split(",")
-                    ' The Airports columns must exist before this call. Fields map by position,
-                    ' lines with more than four fields throw, and lines with fewer leave the rest
-                    ' empty. Lines starting with ";" are skipped.
-                    Airports.Rows.Add(values)
+        Try
+            Do
+                contador = objStreamReader.Peek()
+                If contador > -1 Then
+                    Dim strLine As String = objStreamReader.ReadLine()
+                    If Not strLine Like ";*" Then
+                        Dim values As Object() = strLine.Split(",")
+                        ' The Airports columns must exist before this call. Fields map by
+                        ' position, lines with more than four fields throw, and lines with fewer
+                        ' leave the rest empty. Lines starting with ";" are skipped.
+                        Airports.Rows.Add(values)
+                    End If
                 End If
-            End If
-        Loop Until contador = -1
+            Loop Until contador = -1
+        Finally
+            objStreamReader.Close()
+        End Try
         ' Add the object to the ComboBox
         Filter.DataSource = Airports
         Filter.DisplayMember = "ICAO"

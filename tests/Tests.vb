@@ -214,14 +214,21 @@ Module Tests
     End Sub
 
     Sub ConflictNamesTrailingAircraftWithinItsSeparation()
-        ' Beyond the 50 nm reduced-separation zone, 5 nm apart is more than half the minimum.
-        Dim form As Form1 = Connected(Approach() & Plane(&HF0D0, &H302, "AFR789", 51.47, 1.0, 270, "EGLL", 27) &
-            Plane(&HF0F8, &H303, "AFR790", 51.47, 1.134, 270, "EGLL", 27))
+        ' An aircraft bound for an airport missing from the airports file, then two 3 nm apart on
+        ' headings 355 and 5. Beyond the 50 nm reduced-separation zone, 5 nm apart is more than half
+        ' the minimum.
+        Dim form As Form1 = Connected(Approach() & Plane(&HF0D0, &H601, "UNK601", 51.2, 1.0, 270, "ZZZZ", 9) &
+            Plane(&HF0F8, &H701, "NTH355", 51.0, -0.45, 355, "EGLL", 9) & Plane(&HF120, &H702, "NTH005", 51.05, -0.45, 5, "EGLL", 9) &
+            Plane(&HF148, &H302, "AFR789", 51.47, 1.0, 270, "EGLL", 27) & Plane(&HF170, &H303, "AFR790", 51.47, 1.134, 270, "EGLL", 27))
         form.Disable.Checked = True
-        form.Filter.Text = "EGLL"
+        form.Filter.Text = "*"
         form.MenuItem5.PerformClick()
+        Dim planes As DataRowCollection = Rows(form.DataGrid1)
+        Check(planes.Count = 7 AndAlso IsDBNull(planes(2)("Distance TD")), planes.Count & " aircraft, the one to ZZZZ with no Distance TD")
         Dim conflicts As DataRowCollection = Rows(form.DataGrid2)
-        Check(conflicts.Count = 1, conflicts.Count & " conflicts")
+        Check(conflicts.Count = 2, conflicts.Count & " conflicts")
+        Check(conflicts(1)("Flight1") = "NTH355" AndAlso conflicts(1)("Flight2") = "NTH005", "the pair across north")
+        Near(-10, conflicts(1)("HDG diff"), "HDG diff across north")
         Dim conflict As DataRow = conflicts(0)
         Check(conflict("Flight1") = "BAW123" AndAlso conflict("Flight2") = "DLH456" AndAlso conflict("Airport") = EGLL27L, "the pair")
         Check(conflict("To Move") = "1", "To Move " & conflict("To Move") & ": BAW123 trails")
