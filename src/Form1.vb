@@ -38,12 +38,7 @@ Public Class Form1
 
     Private Sub lee_datos()
         Try
-            Dim status As String
-            Dim origen As String
-            Dim destino As String
-            Dim pista As String
             Dim a, su_offset, su_token, su_size, su_valor As Integer
-            Dim LatB(4) As Byte
             Dim ULat32 As Long
 
             StatusBar1.Panels(1).Text = "Refreshing FS Data"
@@ -64,7 +59,6 @@ Public Class Form1
             StatusBar1.Panels(0).Text = "User position Latitude: " & Format(ULatitude, "F") & " Longitude: " & Format(ULongitude, "F")
 
 
-            Dim avion_entero As Integer
             Dim avion_origen As String
             Dim avion_nombre As String
             Dim avion_destino As String
@@ -222,13 +216,11 @@ Public Class Form1
             StatusBar1.Panels(1).Text = "Calculating conflicts"
             Conflict.Rows.Clear()
             Dim a As Integer
-            Dim b As Integer
             Dim c As Integer
             Dim d As Integer
             Dim distanc As Single
             Dim distanc2 As Single
             Dim Avion As Integer
-            Dim i As Integer
             Dim conf As DataRow
             ' d starts at c, so each pair is visited once. The c = d pair drops out at the Flight
             ' comparison, as does any pair sharing a flight name. Indexes follow the Planes column
