@@ -201,7 +201,7 @@ Public Class Form1
                         contador = contador + 1
                     End If
                 End If
-                su_offset = Val(su_offset + 40)
+                su_offset = su_offset + 40
             Next a
             DataGrid1.DataSource = Planes
             calcula_conflicto()
@@ -237,14 +237,14 @@ Public Class Form1
                             ' Within Reduced nm it is Minimo; beyond that it is half of Minimo (7
                             ' gives 3.5). The value of a becomes separar's divisor, so the target
                             ' used there is 10 or 5 by default.
-                            If Val(Planes.Rows(c).Item(10)) < Val(Reduced.Value) Then
-                                distanc2 = Val(Minimo.Value)
+                            If Val(Planes.Rows(c).Item(10)) < Reduced.Value Then
+                                distanc2 = Minimo.Value
                                 a = 1
                             Else
-                                distanc2 = Val(Minimo.Value) / 2
+                                distanc2 = Minimo.Value / 2
                                 a = 2
                             End If
-                            If distanc < distanc2 And Planes.Rows(c).Item(1) <> Planes.Rows(d).Item(1) And Planes.Rows(c).Item(8) = Planes.Rows(d).Item(8) And Math.Abs((Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5)) + 540) Mod 360 - 180) < Val(Diferencia.Value) Then
+                            If distanc < distanc2 And Planes.Rows(c).Item(1) <> Planes.Rows(d).Item(1) And Planes.Rows(c).Item(8) = Planes.Rows(d).Item(8) And Math.Abs((Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5)) + 540) Mod 360 - 180) < Diferencia.Value Then
                                 ' A result of 1 moves row c and 2 moves row d. Any other result is
                                 ' listed with no distances and moves nothing.
                                 Avion = Funciones_ADF.atras(Val(Planes.Rows(c).Item(2)), Val(Planes.Rows(c).Item(3)), Val(Planes.Rows(d).Item(2)), Val(Planes.Rows(d).Item(3)), Val(Planes.Rows(c).Item(5)))
@@ -261,12 +261,12 @@ Public Class Form1
                                     ' Moves only when Disable is off, the aircraft is under 100 nm
                                     ' from the user and farther than Nomove from its destination.
                                     ' Val reads the "&H" ID string as hex, so "&H1A2B" gives 6699.
-                                    If (Disable.Checked = False) And Val(Planes.Rows(c).Item(11)) < 100 And Val(Planes.Rows(c).Item(10)) > Val(Nomove.Value) Then separar(Val(Planes.Rows(c).Item(0)), distanc, a)
+                                    If (Disable.Checked = False) And Val(Planes.Rows(c).Item(11)) < 100 And Val(Planes.Rows(c).Item(10)) > Nomove.Value Then separar(Val(Planes.Rows(c).Item(0)), distanc, a)
                                 End If
                                 If Avion = 2 Then
                                     conf("Distance TD") = Val(Planes.Rows(d).Item(10))
                                     conf("Distance TU") = Val(Planes.Rows(d).Item(11))
-                                    If (Disable.Checked = False) And Val(Planes.Rows(d).Item(11)) < 100 And Val(Planes.Rows(d).Item(10)) > Val(Nomove.Value) Then separar(Val(Planes.Rows(d).Item(0)), distanc, a)
+                                    If (Disable.Checked = False) And Val(Planes.Rows(d).Item(11)) < 100 And Val(Planes.Rows(d).Item(10)) > Nomove.Value Then separar(Val(Planes.Rows(d).Item(0)), distanc, a)
                                 End If
                                 Conflict.Rows.Add(conf)
                             End If
