@@ -297,19 +297,19 @@ Public Class Form1
     ''' </summary>
     Private Sub Airborne_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Airborne.CheckedChanged
         If Airborne.Checked = True Then
-            Ground.CheckState = 0
+            Ground.CheckState = CheckState.Unchecked
         Else
-            Ground.CheckState = 1
+            Ground.CheckState = CheckState.Checked
         End If
     End Sub
 
     Private Sub Ground_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ground.CheckedChanged
         ' The ground list never moves aircraft, because choosing it forces Disable on.
         If Ground.Checked = True Then
-            Airborne.CheckState = 0
+            Airborne.CheckState = CheckState.Unchecked
             Disable.Checked = True
         Else
-            Airborne.CheckState = 1
+            Airborne.CheckState = CheckState.Checked
         End If
     End Sub
 
