@@ -39,22 +39,22 @@ Public Class Form1
     Private Sub lee_datos()
         Try
             Dim a, su_offset, su_token, su_size, su_valor As Integer
-            Dim ULat32 As Long
+            Dim UPosition64 As Long
 
             StatusBar1.Panels(1).Text = "Refreshing FS Data"
             Planes.Rows.Clear()
             fsuipc.FSUIPC_Read(1376, 8, su_token, su_size)
             fsuipc.FSUIPC_Process(su_valor)
-            fsuipc.FSUIPC_Get(su_token, ULat32)
+            fsuipc.FSUIPC_Get(su_token, UPosition64)
             ' Latitude from the 64-bit value: a raw value of 10001750 * 2^32 gives 90 degrees, and
             ' half of that gives 45.
-            ULatitude = ULat32 * 90.0 / (10001750.0 * 65536.0 * 65536.0)
+            ULatitude = UPosition64 * 90.0 / (10001750.0 * 65536.0 * 65536.0)
 
             fsuipc.FSUIPC_Read(1384, 8, su_token, su_size)
             fsuipc.FSUIPC_Process(su_valor)
-            fsuipc.FSUIPC_Get(su_token, ULat32)
+            fsuipc.FSUIPC_Get(su_token, UPosition64)
             ' Longitude spans the full 64-bit range: a raw value of 2^62 gives 90 degrees.
-            ULongitude = ULat32 * 360.0 / (65536.0 * 65536.0 * 65536.0 * 65536.0)
+            ULongitude = UPosition64 * 360.0 / (65536.0 * 65536.0 * 65536.0 * 65536.0)
 
             StatusBar1.Panels(0).Text = "User position Latitude: " & Format(ULatitude, "F") & " Longitude: " & Format(ULongitude, "F")
 
@@ -63,7 +63,7 @@ Public Class Form1
             Dim avion_nombre As String
             Dim avion_destino As String
             Dim avion_pista As String
-            Dim contador2 As Integer
+            Dim su_offset_plan As Integer
             contador = 0
             ' Airborne and Ground are kept opposite by their handlers, so exactly one base is
             ' chosen.
@@ -79,14 +79,14 @@ Public Class Form1
                 fsuipc.FSUIPC_Read(su_offset, 40, su_token, su_size)
                 fsuipc.FSUIPC_Process(su_valor)
                 fsuipc.FSUIPC_Get(su_token, 40, txt)
-                Dim avion_nombre2 As String
+                Dim avion_id As String
                 Dim row As DataRow
                 ' Two hex digits a byte, so a slot whose first four bytes are zero yields
                 ' "&H00000000" and is skipped.
-                avion_nombre2 = "&H" & Hex(txt(3)).PadLeft(2, "0") & Hex(txt(2)).PadLeft(2, "0") & Hex(txt(1)).PadLeft(2, "0") & Hex(txt(0)).PadLeft(2, "0")
-                If avion_nombre2 <> "&H00000000" Then
+                avion_id = "&H" & Hex(txt(3)).PadLeft(2, "0") & Hex(txt(2)).PadLeft(2, "0") & Hex(txt(1)).PadLeft(2, "0") & Hex(txt(0)).PadLeft(2, "0")
+                If avion_id <> "&H00000000" Then
                     row = Planes.NewRow
-                    row("ID") = avion_nombre2
+                    row("ID") = avion_id
                     For i = 22 To 36
                         If txt(i) <> 0 Then
                             avion_nombre = avion_nombre + Chr(txt(i))
@@ -144,11 +144,11 @@ Public Class Form1
                     ' from &HE000. First ground slot: 53248 + (57472 - 57344) / 2 = 53312. First
                     ' airborne slot: 53248 + (61568 - 57344) / 2 = 55360. The difference is always
                     ' even, so the Integer result is exact.
-                    contador2 = 53248 + (su_offset - 57344) / 2
+                    su_offset_plan = 53248 + (su_offset - 57344) / 2
 
                     ' This read overwrites the first 20 bytes of txt, so every field from the
                     ' 40-byte record has to be taken before this point.
-                    fsuipc.FSUIPC_Read(contador2, 20, su_token, su_size)
+                    fsuipc.FSUIPC_Read(su_offset_plan, 20, su_token, su_size)
                     fsuipc.FSUIPC_Process(su_valor)
                     fsuipc.FSUIPC_Get(su_token, 20, txt)
                     ' Origin is bytes 8 to 11 and destination is bytes 12 to 15. Zero bytes are
@@ -215,11 +215,11 @@ Public Class Form1
         Try
             StatusBar1.Panels(1).Text = "Calculating conflicts"
             Conflict.Rows.Clear()
-            Dim a As Integer
+            Dim divisor As Integer
             Dim c As Integer
             Dim d As Integer
             Dim distanc As Single
-            Dim distanc2 As Single
+            Dim separacion_minima As Single
             Dim Avion As Integer
             Dim conf As DataRow
             ' d starts at c, so each pair is visited once. The c = d pair drops out at the Flight
@@ -235,16 +235,16 @@ Public Class Form1
                             distanc = Funciones_ADF.distance(Val(Planes.Rows(c).Item(2)), Val(Planes.Rows(c).Item(3)), Val(Planes.Rows(d).Item(2)), Val(Planes.Rows(d).Item(3)), "N")
                             ' The threshold depends only on row c's distance to destination.
                             ' Within Reduced nm it is Minimo; beyond that it is half of Minimo (7
-                            ' gives 3.5). The value of a becomes separar's divisor, so the target
-                            ' used there is 10 or 5 by default.
+                            ' gives 3.5). divisor goes on to separar, so the target used there is
+                            ' 10 or 5 by default.
                             If Val(Planes.Rows(c).Item(10)) < Reduced.Value Then
-                                distanc2 = Minimo.Value
-                                a = 1
+                                separacion_minima = Minimo.Value
+                                divisor = 1
                             Else
-                                distanc2 = Minimo.Value / 2
-                                a = 2
+                                separacion_minima = Minimo.Value / 2
+                                divisor = 2
                             End If
-                            If distanc < distanc2 And Planes.Rows(c).Item(1) <> Planes.Rows(d).Item(1) And Planes.Rows(c).Item(8) = Planes.Rows(d).Item(8) And Math.Abs((Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5)) + 540) Mod 360 - 180) < Diferencia.Value Then
+                            If distanc < separacion_minima And Planes.Rows(c).Item(1) <> Planes.Rows(d).Item(1) And Planes.Rows(c).Item(8) = Planes.Rows(d).Item(8) And Math.Abs((Val(Planes.Rows(c).Item(5)) - Val(Planes.Rows(d).Item(5)) + 540) Mod 360 - 180) < Diferencia.Value Then
                                 ' A result of 1 moves row c and 2 moves row d. Any other result is
                                 ' listed with no distances and moves nothing.
                                 Avion = Funciones_ADF.atras(Val(Planes.Rows(c).Item(2)), Val(Planes.Rows(c).Item(3)), Val(Planes.Rows(d).Item(2)), Val(Planes.Rows(d).Item(3)), Val(Planes.Rows(c).Item(5)))
@@ -261,12 +261,12 @@ Public Class Form1
                                     ' Moves only when Disable is off, the aircraft is under 100 nm
                                     ' from the user and farther than Nomove from its destination.
                                     ' Val reads the "&H" ID string as hex, so "&H1A2B" gives 6699.
-                                    If (Disable.Checked = False) And Val(Planes.Rows(c).Item(11)) < 100 And Val(Planes.Rows(c).Item(10)) > Nomove.Value Then separar(Val(Planes.Rows(c).Item(0)), distanc, a)
+                                    If (Disable.Checked = False) And Val(Planes.Rows(c).Item(11)) < 100 And Val(Planes.Rows(c).Item(10)) > Nomove.Value Then separar(Val(Planes.Rows(c).Item(0)), distanc, divisor)
                                 End If
                                 If Avion = 2 Then
                                     conf("Distance TD") = Val(Planes.Rows(d).Item(10))
                                     conf("Distance TU") = Val(Planes.Rows(d).Item(11))
-                                    If (Disable.Checked = False) And Val(Planes.Rows(d).Item(11)) < 100 And Val(Planes.Rows(d).Item(10)) > Nomove.Value Then separar(Val(Planes.Rows(d).Item(0)), distanc, a)
+                                    If (Disable.Checked = False) And Val(Planes.Rows(d).Item(11)) < 100 And Val(Planes.Rows(d).Item(10)) > Nomove.Value Then separar(Val(Planes.Rows(d).Item(0)), distanc, divisor)
                                 End If
                                 Conflict.Rows.Add(conf)
                             End If
@@ -389,11 +389,11 @@ Public Class Form1
                             fsuipc.FSUIPC_Write(&H2900, plane_id3, su_token, su_result)
                             fsuipc.FSUIPC_Process(su_valor)
                         Next
-                        Dim aviso3 As Integer
-                        aviso3 = ((target.Value / divisor - dist) / 0.9) * 1000
-                        If aviso3 < 0.5 Then aviso3 = 1
-                        StatusBar1.Panels(4).Text = "B " + Str(aviso3)
-                        Conflict3.Interval = aviso3
+                        Dim aviso As Integer
+                        aviso = ((target.Value / divisor - dist) / 0.9) * 1000
+                        If aviso < 0.5 Then aviso = 1
+                        StatusBar1.Panels(4).Text = "B " + Str(aviso)
+                        Conflict3.Interval = aviso
                         Conflict3.Start()
                     End If
                 End If
@@ -413,7 +413,7 @@ Public Class Form1
     ''' Runs aviso ms after separar took slot 1. It sends its commands for plane_id first and clears
     ''' the slot afterwards, so the id is still set while the commands are written.
     ''' </summary>
-    Private Sub Conflict1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Conflict1.Tick
+    Private Sub Conflict1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Conflict1.Tick
         Conflict1.Stop()
         Dim contador As Integer
         Dim su_token, su_result, su_valor As Integer
@@ -488,13 +488,13 @@ Public Class Form1
     End Sub
     Private Sub lee_Airports()
 
-        Dim contador As Integer
+        Dim siguiente As Integer
         Dim objStreamReader As StreamReader
         objStreamReader = File.OpenText(Application.StartupPath + "\Airports_FS2004.csv")
         Try
             Do
-                contador = objStreamReader.Peek()
-                If contador > -1 Then
+                siguiente = objStreamReader.Peek()
+                If siguiente > -1 Then
                     Dim strLine As String = objStreamReader.ReadLine()
                     If Not strLine Like ";*" Then
                         Dim values As Object() = strLine.Split(",")
@@ -504,7 +504,7 @@ Public Class Form1
                         Airports.Rows.Add(values)
                     End If
                 End If
-            Loop Until contador = -1
+            Loop Until siguiente = -1
         Finally
             objStreamReader.Close()
         End Try
